@@ -7,7 +7,7 @@ Public Class CheckFolder
     ''' name of the last CSV scanned, whether or not it matched.
     ''' </summary>
     Function checkFolderFunction(ByVal Infolder As String, ByRef Kanrifiles() As String, ByRef kanriname As String)
-        Dim img25kdialog As New img25kdialog
+        Dim img25kdialog As img25kdialog = Form1Instance
         Dim kariname As String
         ' With an empty folder path nothing is scanned, and Kanrifiles comes back as it was passed
         ' in.

@@ -20,7 +20,7 @@ Namespace My
 
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)> _
         Private Shared Sub AutoSaveSettings(ByVal sender As Global.System.Object, ByVal e As Global.System.EventArgs)
-            If My.Application.SaveMySettingsOnExit Then
+            If My.MyProject.Application.SaveMySettingsOnExit Then
                 My.Settings.Save()
             End If
         End Sub
@@ -34,7 +34,7 @@ Namespace My
                    If Not addedHandler Then
                         SyncLock addedHandlerLockObject
                             If Not addedHandler Then
-                                AddHandler My.Application.Shutdown, AddressOf AutoSaveSettings
+                                AddHandler My.MyProject.Application.Shutdown, AddressOf AutoSaveSettings
                                 addedHandler = True
                             End If
                         End SyncLock
