@@ -1,5 +1,4 @@
 Imports ESRI.ArcGIS.ArcMapUI
-Imports ESRI.ArcGIS.Desktop.AddIns
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
