@@ -32,7 +32,7 @@ Public Class OpenDialog
                 ' returned.
                 Try
                     'ダイアログメッセージの呼び出し
-                    R = SHMessageBoxCheck(IntPtr.Zero, "このツールは数値地図25000（地図画像）、数値地図50000（地図画像）、数値地図200000（地図画像）を対象とするツールです。", "数値地図画像変換ツール", 0, 0, "DMRaster")
+                    R = SHMessageBoxCheck(IntPtr.Zero, "このツールは数値地図25000（地図画像）、数値地図50000（地図画像）、数値地図200000（地図画像）を対象とするツールです。", "数値地図画像変換ツール", MessageBoxCheckFlags.MB_OK, 0, "DMRaster")
 
                 Catch ex As Exception
                     MessageBox.Show(ex.Message)
@@ -135,7 +135,7 @@ Public Module WindowsSDK
             ) As Long
 
     ''' <summary>
-    ''' These match the Win32 MB_ values. OpenDialog passes 0 directly instead of using these names.
+    ''' These match the Win32 MB_ values.
     ''' </summary>
     Enum MessageBoxCheckFlags As Integer
         MB_OK = 0                     ' ＯＫ ボタンだけのメッセージ ボックス。
