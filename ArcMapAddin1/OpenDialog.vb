@@ -52,20 +52,20 @@ Public Class OpenDialog
     End Sub
 
     ''' <summary>
-    ''' isFormName is the caller's field and gets the first dialog's title. On later clicks, a
+    ''' formName is the caller's field and gets the first dialog's title. On later clicks, a
     ''' dialog is shown only when no open form has that title. A new dialog object is built on every
     ''' call, even when it is not shown.
     ''' </summary>
-    Private Sub FormShow(ByRef isFormName As String)
+    Private Sub FormShow(ByRef formName As String)
         Dim newFrm = New Standard.img25kdialog(My.ArcMap.Application)
         Dim frm As Form
 
-        If isFormName.Length = 0 Then
+        If formName.Length = 0 Then
             newFrm.Show()
-            isFormName = newFrm.Text
+            formName = newFrm.Text
         Else
             For Each frm In System.Windows.Forms.Application.OpenForms()
-                If frm.Text = isFormName Then
+                If frm.Text = formName Then
                     Exit Sub
                 End If
             Next
