@@ -29,14 +29,14 @@ Public Class CheckFolder
                 kanriname = StrConv(kanriname, VbStrConv.Uppercase)
 
                 ' Only these seven index names are listed, in upper case. Case is ignored because
-                ' the name was already uppercased.
-                If StrConv(kanriname, VbStrConv.Uppercase) = "KANRI.CSV" Or
-                    StrConv(kanriname, VbStrConv.Uppercase) = "KANRI2K.CSV" Or
-                    StrConv(kanriname, VbStrConv.Uppercase) = "KANRI2KW.CSV" Or
-                    StrConv(kanriname, VbStrConv.Uppercase) = "KANRI2KN.CSV" Or
-                    StrConv(kanriname, VbStrConv.Uppercase) = "KANRI2KZ.CSV" Or
-                    StrConv(kanriname, VbStrConv.Uppercase) = "KANRI2KN_ALL.CSV" Or
-                    StrConv(kanriname, VbStrConv.Uppercase) = "KANRI2KW_ALL.CSV" Then
+                ' the name is uppercased above.
+                If kanriname = "KANRI.CSV" Or
+                    kanriname = "KANRI2K.CSV" Or
+                    kanriname = "KANRI2KW.CSV" Or
+                    kanriname = "KANRI2KN.CSV" Or
+                    kanriname = "KANRI2KZ.CSV" Or
+                    kanriname = "KANRI2KN_ALL.CSV" Or
+                    kanriname = "KANRI2KW_ALL.CSV" Then
                     img25kdialog.kanrifilebox.Items.Add(kanriname)
                 End If
 
