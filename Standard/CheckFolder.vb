@@ -1,13 +1,13 @@
 Imports Microsoft.VisualBasic.FileIO.FileSystem
 Imports System.IO
 Public Class CheckFolder
-    Public Shared Property Form1Instance As img25kdialog
+    Public Shared Property DialogInstance As img25kdialog
     ''' <summary>
     ''' Returns an Object array {Kanrifiles, kanriname}. kanriname ends up holding the uppercased
     ''' name of the last CSV scanned, whether or not it matched.
     ''' </summary>
     Function checkFolderFunction(ByVal Infolder As String, ByRef Kanrifiles() As String, ByRef kanriname As String)
-        Dim img25kdialog As img25kdialog = Form1Instance
+        Dim img25kdialog As img25kdialog = DialogInstance
         Dim kariname As String
         ' With an empty folder path nothing is scanned, and Kanrifiles comes back as it was passed
         ' in.

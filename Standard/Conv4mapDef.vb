@@ -7,7 +7,7 @@ Imports ESRI.ArcGIS.Geometry
 
 Public Class Conv4mapDef
     Public Function FindLayer(ByVal lyName As String) As ILayer
-        Dim pMxDocument As IMxDocument = CheckFolder.Form1Instance.m_application.Document
+        Dim pMxDocument As IMxDocument = CheckFolder.DialogInstance.m_application.Document
         Dim pMap As IMap = pMxDocument.FocusMap
         Dim layercount As Integer = pMap.LayerCount - 1
         Dim layer As ILayer = Nothing

@@ -20,7 +20,7 @@ Public Class img25kdialog
     Public Sub New(ByVal application As IApplication)
         InitializeComponent()
         m_application = application
-        CheckFolder.Form1Instance = Me
+        CheckFolder.DialogInstance = Me
     End Sub
 
     Private Sub browsebutton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles browsebutton.Click
@@ -36,7 +36,7 @@ Public Class img25kdialog
     Private Sub infolderbox_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles infolderbox.TextChanged
         Dim kanriname As String = ""
         If IO.Directory.Exists(infolderbox.Text) Then
-            CheckFolder.Form1Instance = Me
+            CheckFolder.DialogInstance = Me
             Call New CheckFolder().checkFolderFunction(infolderbox.Text, m_kanrifiles, kanriname)
         End If
     End Sub
