@@ -15,56 +15,29 @@ Public Class ReadKanri
     Public Shared Sub GetSubfolders(ByVal folderName As String, ByRef subFolders As ArrayList, ByRef imageNames As ArrayList, ByRef ImagefileNum As Long, ByVal scale As String)
         Dim subFolder As String
         Dim tmp() As String
-        Dim subsub As String = "" 'ファイル名
-        Dim subsub_last As String = ""
-        Dim subsub_next As String = ""
         ' Scale "200000" reads files directly in folderName; any other scale reads only its
         ' immediate subfolders, one level down.
         If scale = "200000" Then
-            subsub_next = folderName
-
             '拡張子がtifのファイル名を見つけて配列にコピー
-            tmp = Directory.GetFiles(subsub_next, "*.TIF")
+            tmp = Directory.GetFiles(folderName, "*.TIF")
 
             '20万レイヤーのファイル配列数を見てる。
-            Dim j As Integer = 0
-            Dim k As String = ""
-
             Dim i As Integer
             For i = 0 To tmp.Length - 1
-                k = ""
-                k = tmp(i)
-
-
-                subsub_last = ""
-                subsub_last = Io.Path.GetFileNameWithoutExtension(k)
-                imageNames.Add(subsub_last)
-
+                imageNames.Add(IO.Path.GetFileNameWithoutExtension(tmp(i)))
             Next
             ImagefileNum += tmp.Length
 
         Else
             For Each subFolder In Directory.GetDirectories(folderName)
                 subFolders.Add(subFolder)
-                subsub_next = subFolder
-
                 '拡張子がtifのファイル名を見つけて配列にコピー
-                tmp = Directory.GetFiles(subsub_next, "*.TIF")
+                tmp = Directory.GetFiles(subFolder, "*.TIF")
 
                 '2.5万レイヤーのファイル配列数を見てる。
-                Dim j As Integer = 0
-                Dim k As String = ""
-
                 Dim i As Integer
                 For i = 0 To tmp.Length - 1
-                    k = ""
-                    k = tmp(i)
-
-
-                    subsub_last = ""
-                    subsub_last = Io.Path.GetFileNameWithoutExtension(k)
-                    imageNames.Add(subsub_last)
-
+                    imageNames.Add(IO.Path.GetFileNameWithoutExtension(tmp(i)))
                 Next
                 ImagefileNum += tmp.Length
             Next
