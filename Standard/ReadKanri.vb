@@ -59,7 +59,6 @@ Public Class ReadKanri
     Public Shared Sub ReadKanriName(ByVal Kanritxt As String, ByVal kanriname As String, ByVal LayerIndex As Integer, ByRef str As String)
         Dim tmp() As String
         Dim index As Integer = 1
-        Dim j As Integer = 0
         Dim tmpMeshcode As String
 
         Dim tmpKanri As String = ""
@@ -80,9 +79,6 @@ Public Class ReadKanri
                     If tmp(0) <> "" Then
                         If str = "" Then
                             str = str & "mesh_code = " & tmp(0)
-                        ElseIf str = "" Then
-                            str = str & "mesh_code = " & tmp(0)
-
                         Else
                             str = str & " or " & "mesh_code = " & tmp(0)
 
