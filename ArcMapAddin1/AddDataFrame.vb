@@ -146,11 +146,9 @@ Public Class LayerComparer
     Implements IComparer(Of ILayer)
     Public Function Compare(ByVal x As ILayer, ByVal y As ILayer) As Integer _
                     Implements IComparer(Of ILayer).Compare
-        Dim xy As String = x.Name
-        Dim yy As String = y.Name
         ' The arguments are swapped, which gives descending order by name. String.Compare here is
         ' culture-sensitive and case-sensitive.
-        Return String.Compare(yy, xy)
+        Return String.Compare(y.Name, x.Name)
     End Function
 End Class
 #End Region
